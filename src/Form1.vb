@@ -16,7 +16,9 @@ Public Class Form1
                     WriteQuelle.Items.Add(Laufwerk.Name & " " & sDrive)
                     ReadQuelle.Items.Add(Laufwerk.Name & " " & sDrive)
                 Else
-                    ' VolumeLabel throws when no medium is inserted; the drive is still listed.
+                    ' VolumeLabel throws when no medium is inserted; the drive is still listed, with
+                    ' no label.
+                    label = Nothing
                     Try
                         label = Laufwerk.VolumeLabel
                     Catch ex As Exception
@@ -131,26 +133,30 @@ Public Class Form1
         End If
         FileOpen(dateinummer, SpeicherPfad, OpenMode.Binary, OpenAccess.Write)
 
-        ' Each pass copies one 512-byte sector; sectors 0 to 2879 make 2880 × 512 = 1,474,560
-        ' bytes, the size of a 1.44 MB floppy.
-        For i As Integer = Anfang To Ende
-            ProgressBar1.Value = i
-            ' Lets the progress bar repaint while the UI thread is busy reading.
-            My.Application.DoEvents()
+        Try
+            ' Each pass copies one 512-byte sector; sectors 0 to 2879 make 2880 × 512 = 1,474,560
+            ' bytes, the size of a 1.44 MB floppy.
+            For i As Integer = Anfang To Ende
+                ProgressBar1.Value = i
+                ' Lets the progress bar repaint while the UI thread is busy reading.
+                My.Application.DoEvents()
 
-            If i < Ende Then
-                ' FilePut positions start at 1, so sector i lands at byte i * 512 + 1; sector 3
-                ' starts at byte 1537.
-                FilePut(dateinummer, RawAccess.RAWRead(Laufwerk, i, False), i * SektorSize + 1, False)
-            End If
+                If i < Ende Then
+                    ' FilePut positions start at 1, so sector i lands at byte i * 512 + 1; sector 3
+                    ' starts at byte 1537.
+                    FilePut(dateinummer, RawAccess.SectorEncoding.GetBytes(RawAccess.RAWRead(Laufwerk, i, False)), i * SektorSize + 1, False)
+                End If
 
-            If i >= Ende Then
-                ' The last argument is True only for the final sector, 2879.
-                FilePut(dateinummer, RawAccess.RAWRead(Laufwerk, i, True), i * SektorSize + 1, False)
-            End If
+                If i >= Ende Then
+                    ' The last argument is True only for the final sector, 2879.
+                    FilePut(dateinummer, RawAccess.SectorEncoding.GetBytes(RawAccess.RAWRead(Laufwerk, i, True)), i * SektorSize + 1, False)
+                End If
 
-        Next i
-        FileClose(dateinummer)
+            Next i
+        Finally
+            ' A failed read raises an error; the image file is closed all the same.
+            FileClose(dateinummer)
+        End Try
         ProgressBar1.Value = 0
     End Sub
 

@@ -35,9 +35,15 @@ Module RAWDiskAccess
     Public hDevice As Integer
 
     ''' <summary>
+    ''' Carries each sector's bytes as a string of the same length, one character a byte
+    ''' (ISO-8859-1), whatever the system's default encoding is.
+    ''' </summary>
+    Private ReadOnly SectorEncoding As System.Text.Encoding = System.Text.Encoding.GetEncoding(28591)
+
+    ''' <summary>
     ''' Reads the 512-byte sector at byte offset SectorToRead * 512 (sector 3 starts at byte 1536)
-    ''' and returns it as a string in Encoding.Default. Returns Nothing if the device cannot be
-    ''' opened.
+    ''' and returns it as a string in SectorEncoding. Raises an error if the device cannot be opened
+    ''' or the sector cannot be read.
     ''' </summary>
     Public Function RAWRead(ByVal rDrive As String, ByVal SectorToRead As Integer, ByVal LastSectorToRead As Boolean) As String
 
@@ -66,19 +72,22 @@ Module RAWDiskAccess
         If hDevice < 1 Then
 
             'open the disk using CreateFile API
-            hDevice = CreateFile(rDrive, GENERIC_READ Or GENERIC_WRITE, 0, 0, OPEN_EXISTING, 0, 0)
+            hDevice = CreateFile(rDrive, GENERIC_READ Or GENERIC_WRITE, FILE_SHARE_READ Or FILE_SHARE_WRITE, 0, OPEN_EXISTING, 0, 0)
             'if unsuccesful, hDevice=INVALID_HANDLE_VALUE =-1
 
         End If
 
         ' A failed open leaves hDevice at -1, which is below 1, so the next call tries to open the
         ' device again.
-        If hDevice = INVALID_HANDLE_VALUE Then Exit Function
+        If hDevice = INVALID_HANDLE_VALUE Then Throw New System.ComponentModel.Win32Exception()
 
         'position the record pointer
         'by moving the ownly The pointer may only be moved in sector size multiples.
 
-        SetFilePointer(hDevice, SectorToRead * lngSectorSize, 0, FILE_BEGIN)
+        ' The byte offset SectorToRead * 512 in two halves: the low 32 bits (the shift drops the rest
+        ' without overflow) and the high 32 bits in bhi.
+        bhi = SectorToRead >> 23
+        SetFilePointer(hDevice, SectorToRead << 9, bhi, FILE_BEGIN)
 
         'allocate the buffer
         ReDim bBFromC(0 To intTo - 1)
@@ -86,13 +95,18 @@ Module RAWDiskAccess
         ReDim bWorksheet(0 To 1 * lngSectorSize - 1)
 
         'read Windows prefetched sector data into worksheet
-        ReadFile(hDevice, bWorksheet(0), UBound(bWorksheet) + 1, lBytesRead, 0)
+        ' A failed read, or one past the end of the disk, is an error and not a zero-filled sector.
+        If ReadFile(hDevice, bWorksheet(0), UBound(bWorksheet) + 1, lBytesRead, 0) = 0 Or lBytesRead < intTo Then
+            CloseHandle(hDevice)
+            hDevice = 0
+            Throw New IO.IOException()
+        End If
 
         'copy data to buffer
         CopyMemory(bBFromC(0), bWorksheet(0), intTo)
 
         'convert to string
-        strWork = System.Text.Encoding.Default.GetString(bBFromC)
+        strWork = SectorEncoding.GetString(bBFromC)
 
         ' As long as the next block is not executed the handle remains open
         ' By doing so
@@ -114,10 +128,10 @@ Module RAWDiskAccess
     End Function
 
     ''' <summary>
-    ''' Returns the number of bytes written, or 0 if the device cannot be opened. SectorToWrite is a
-    ''' Short, so only sectors up to 32767 can be addressed.
+    ''' Returns the number of bytes written. Raises an error if the device cannot be opened or the
+    ''' write fails.
     ''' </summary>
-    Function rawwrite(ByVal rDrive As String, ByVal SectorToWrite As Short, ByVal writestring As String, ByVal LastSectorToWrite As Boolean) As Short
+    Function rawwrite(ByVal rDrive As String, ByVal SectorToWrite As Integer, ByVal writestring As String, ByVal LastSectorToWrite As Boolean) As Short
         'Variables used by this function
         Dim sngResult As Single
         Dim strWork As String
@@ -145,7 +159,7 @@ Module RAWDiskAccess
         'this step is not necessary but it saves time
         'so we don't need to open it again and again because ReadFile
         'does not close the handle
-        bDToC = System.Text.Encoding.Default.GetBytes(writestring)
+        bDToC = SectorEncoding.GetBytes(writestring)
 
         lngMove = SectorToWrite 'Set Lowerbounds and Upperbounds
         lngSectorSize = 512
@@ -159,13 +173,13 @@ Module RAWDiskAccess
         End If
 
         'check for handle errors
-        If hDevice = INVALID_HANDLE_VALUE Then Return 0
+        If hDevice = INVALID_HANDLE_VALUE Then Throw New System.ComponentModel.Win32Exception()
 
         'Allocate the worksheet
         ReDim bWorksheet(0 To (1 * lBytesWritten - 1))
 
-        'Copy the 0 frag sector to the worksheet
-        CopyMemory(bWorksheet(0), bDToC(0), Len(bDToC(0)))
+        'Copy the 0 frag sector to the worksheet; a shorter sector leaves zeros at its end
+        CopyMemory(bWorksheet(0), bDToC(0), Math.Min(bDToC.Length, lBytesWritten))
 
 
         'Position the Sector Record
@@ -173,10 +187,16 @@ Module RAWDiskAccess
         'This is the only function you call to access a specific disk
         'offset. The sector can be moved only in sector byte size
         'multiples
-        SetFilePointer(hDevice, SectorToWrite * lBytesWritten, 0, FILE_BEGIN)
+        'The byte offset in two halves, as in RAWRead
+        holdmove = SectorToWrite >> 23
+        SetFilePointer(hDevice, SectorToWrite << 9, holdmove, FILE_BEGIN)
 
-        'Write to the Sector Record
-        WriteFile(hDevice, bDToC(0), lBytesWritten, bnum, 0)
+        'Write the worksheet to the Sector Record
+        If WriteFile(hDevice, bWorksheet(0), lBytesWritten, bnum, 0) = 0 Or bnum < lBytesWritten Then
+            CloseHandle(hDevice)
+            hDevice = 0
+            Throw New IO.IOException()
+        End If
 
         'update result status
         rawwrite = bnum
@@ -204,19 +224,26 @@ Module RAWDiskAccess
         ' 1025, leaving the bytes before it unwritten.
         FileOpen(Dateinummer, SpeichernNach, OpenMode.Binary, OpenAccess.Write)
 
-        For Zähler = StartSektor To EndeSektor
-            ' Keeps the form responsive during long sector loops.
-            My.Application.DoEvents()
-            If Zähler < EndeSektor Then
-                FilePut(Dateinummer, RAWRead(Laufwerk_oder_Datei, Zähler, False), (Zähler * Größe_Pro_Sektor) + 1)
+        Try
+            For Zähler = StartSektor To EndeSektor
+                ' Keeps the form responsive during long sector loops.
+                My.Application.DoEvents()
+                If Zähler < EndeSektor Then
+                    FilePut(Dateinummer, SectorEncoding.GetBytes(RAWRead(Laufwerk_oder_Datei, Zähler, False)), (CLng(Zähler) * Größe_Pro_Sektor) + 1)
+                End If
+                ' Only the final sector passes True, so the device handle is closed once, after the
+                ' last read; an error that stops the loop closes it in Finally.
+                If Zähler >= EndeSektor Then
+                    FilePut(Dateinummer, SectorEncoding.GetBytes(RAWRead(Laufwerk_oder_Datei, Zähler, True)), (CLng(Zähler) * Größe_Pro_Sektor) + 1)
+                End If
+            Next Zähler
+        Finally
+            FileClose(Dateinummer)
+            If hDevice > 0 Then
+                CloseHandle(hDevice)
+                hDevice = 0
             End If
-            ' Only the final sector passes True, so the device handle is closed once, after the
-            ' last read.
-            If Zähler >= EndeSektor Then
-                FilePut(Dateinummer, RAWRead(Laufwerk_oder_Datei, Zähler, True), (Zähler * Größe_Pro_Sektor) + 1)
-            End If
-        Next Zähler
-        FileClose(Dateinummer)
+        End Try
 
     End Sub
 
@@ -229,26 +256,32 @@ Module RAWDiskAccess
         Dim Text As String
         Dim Zähler
         Dim StringSektor As String
+        Dim Sektor(Größe_Pro_Sektor - 1) As Byte
 
         Dateinummer = FreeFile()
         FileOpen(Dateinummer, LesenVon, OpenMode.Binary, OpenAccess.Read)
 
-        ' FileGet fills as many bytes as the string already holds, so the buffer is sized to one
-        ' sector first.
-        StringSektor = Space(Größe_Pro_Sektor)
-        For Zähler = StartSektor To EndeSektor
-            My.Application.DoEvents()
-            FileGet(Dateinummer, StringSektor, (Zähler * Größe_Pro_Sektor) + 1, False)
-            If Zähler < EndeSektor Then
-                Debug.Print(rawwrite(Laufwerk_oder_Datei, Zähler, StringSektor, False))
-            End If
-            If Zähler >= EndeSektor Then
-                Debug.Print(rawwrite(Laufwerk_oder_Datei, Zähler, StringSektor, True))
-            End If
+        ' FileGet fills as many bytes as the array holds, so the buffer is sized to one sector.
+        Try
+            For Zähler = StartSektor To EndeSektor
+                My.Application.DoEvents()
+                FileGet(Dateinummer, Sektor, (Zähler * Größe_Pro_Sektor) + 1, False)
+                StringSektor = SectorEncoding.GetString(Sektor)
+                If Zähler < EndeSektor Then
+                    Debug.Print(rawwrite(Laufwerk_oder_Datei, Zähler, StringSektor, False))
+                End If
+                If Zähler >= EndeSektor Then
+                    Debug.Print(rawwrite(Laufwerk_oder_Datei, Zähler, StringSektor, True))
+                End If
 
-        Next Zähler
-
-        FileClose(Dateinummer)
+            Next Zähler
+        Finally
+            FileClose(Dateinummer)
+            If hDevice > 0 Then
+                CloseHandle(hDevice)
+                hDevice = 0
+            End If
+        End Try
 
     End Sub
 

@@ -78,6 +78,12 @@ Private Declare Function SetFilePointer Lib "kernel32" (ByVal hFile As Integer, 
 ''' </summary>
 Public hDevice As Integer
 
+''' <summary>
+''' Carries each sector's bytes as a string of the same length, one character a byte (ISO-8859-1),
+''' whatever the system's default encoding is; the image file takes the bytes themselves.
+''' </summary>
+Public ReadOnly SectorEncoding As System.Text.Encoding = System.Text.Encoding.GetEncoding(28591)
+
 Public Function RAWRead(ByVal rDrive As String, ByVal SectorToRead As Integer, ByVal LastSectorToRead As Boolean) As String
     Dim MaxBuffer As Integer, Result As Integer, ByteCount As Integer, Adresse As Integer
     Dim Buffer() As Byte, CharBuffer() As Byte
@@ -93,19 +99,27 @@ Public Function RAWRead(ByVal rDrive As String, ByVal SectorToRead As Integer, B
         hDevice = CType(CreateFile(rDrive, FILE_ACCESS_RIGHTS.GENERIC_READ, IO.FileShare.Read, 0, IO.FileMode.Open, 0, IntPtr.Zero), Integer)
     End If
     If hDevice = (-1) Then
-        Exit Function
+        Throw New System.ComponentModel.Win32Exception()
     End If
 
-    ' Byte offset is sector times 512, for example sector 3 starts at byte 1536.
-    Result = SetFilePointer(hDevice, SectorToRead * MaxBuffer, 0, FILE_BEGIN)
+    ' Byte offset is sector times 512, for example sector 3 starts at byte 1536. It goes in two
+    ' halves: the low 32 bits (the shift drops the rest without overflow) and the high 32 bits.
+    Dim OffsetHigh As Integer = SectorToRead >> 23
+    Result = SetFilePointer(hDevice, SectorToRead << 9, OffsetHigh, FILE_BEGIN)
 
     ReDim Buffer(ByteCount - 1)
     ReDim CharBuffer(1 * MaxBuffer - 1)
 
     Result = ReadFile(hDevice, CharBuffer, UBound(CharBuffer) + 1, BytesRead, 0)
+    ' A failed read, or one past the end of the source, is an error and not a zero-filled sector.
+    If Result = 0 Or BytesRead < ByteCount Then
+        CloseHandle(hDevice)
+        hDevice = 0
+        Throw New IO.IOException()
+    End If
     ' The sector's bytes are carried as a string; rawwrite turns them back into bytes with the
     ' same encoding.
-    rreturn = System.Text.Encoding.Default.GetString(CharBuffer)
+    rreturn = SectorEncoding.GetString(CharBuffer)
 
     If LastSectorToRead = True Then
         CloseHandle(hDevice)
@@ -114,7 +128,7 @@ Public Function RAWRead(ByVal rDrive As String, ByVal SectorToRead As Integer, B
     RAWRead = rreturn
 End Function
 
-Public Function rawwrite(ByVal rDrive As String, ByVal SectorToWrite As Short, ByVal writestring As String, ByVal LastSectorToWrite As Boolean) As Short
+Public Function rawwrite(ByVal rDrive As String, ByVal SectorToWrite As Integer, ByVal writestring As String, ByVal LastSectorToWrite As Boolean) As Short
 
     Dim MaxBuffer As Integer, ByteCounts As Integer
     Dim charBuffer() As Byte
@@ -123,19 +137,26 @@ Public Function rawwrite(ByVal rDrive As String, ByVal SectorToWrite As Short, B
 
     MaxBuffer = 512
     ByteCounts = 512
-    charBuffer = System.Text.Encoding.Default.GetBytes(writestring)
+    charBuffer = SectorEncoding.GetBytes(writestring)
+    ' The write always sends 512 bytes; a shorter writestring is padded with zeros.
+    ReDim Preserve charBuffer(ByteCounts - 1)
 
-    ' The write always sends 512 bytes, so writestring must encode to at least 512 bytes.
     If hDevice < 1 Then hDevice = CType(CreateFile(rDrive, FILE_ACCESS_RIGHTS.GENERIC_WRITE, IO.FileShare.None, IntPtr.Zero, IO.FileMode.Open, 0, IntPtr.Zero), Integer)
     If hDevice = INVALID_HANDLE_VALUE Then
-        rawwrite = 0
-        Exit Function
+        Throw New System.ComponentModel.Win32Exception()
     End If
-    Dim tsuccess As Integer = SetFilePointer(hDevice, SectorToWrite * ByteCounts, 0, FILE_BEGIN)
+    ' The byte offset in two halves, as in RAWRead.
+    Dim OffsetHigh As Integer = SectorToWrite >> 23
+    Dim tsuccess As Integer = SetFilePointer(hDevice, SectorToWrite << 9, OffsetHigh, FILE_BEGIN)
 
     tsuccess = WriteFile(hDevice, charBuffer, ByteCounts, bytesWritten, 0)
+    If tsuccess = 0 Or bytesWritten < ByteCounts Then
+        CloseHandle(hDevice)
+        hDevice = 0
+        Throw New IO.IOException()
+    End If
 
-    ' Bytes written, or 0 when the drive could not be opened.
+    ' Bytes written.
     rawwrite = CShort(bytesWritten)
     If LastSectorToWrite = True Then
         CloseHandle(hDevice)
@@ -158,24 +179,30 @@ Sub SektorLesen(ByVal Laufwerk_oder_Datei As String, _
 
     FileOpen(File, SpeichernNach, OpenMode.Binary, OpenAccess.Write)
 
-    ' The handle is closed only when the loop reaches EndeSektor. If StartSektor is greater than
-    ' EndeSektor, nothing is opened.
-    For b = StartSektor To EndeSektor
-        My.Application.DoEvents()
+    ' The handle is closed when the loop reaches EndeSektor, or by Finally when an error stops it.
+    ' If StartSektor is greater than EndeSektor, nothing is opened.
+    Try
+        For b = StartSektor To EndeSektor
+            My.Application.DoEvents()
 
-        If b < EndeSektor Then
-            ' FilePut positions start at 1, for example sector 2 at 512 bytes goes to position
-            ' 1025.
-            FilePut(File, RAWRead(Laufwerk_oder_Datei, b, False), b * Größe_Pro_Sektor + 1)
+            If b < EndeSektor Then
+                ' FilePut positions start at 1, for example sector 2 at 512 bytes goes to position
+                ' 1025.
+                FilePut(File, SectorEncoding.GetBytes(RAWRead(Laufwerk_oder_Datei, b, False)), CLng(b) * Größe_Pro_Sektor + 1)
+            End If
+
+            If b >= EndeSektor Then
+                FilePut(File, SectorEncoding.GetBytes(RAWRead(Laufwerk_oder_Datei, b, True)), CLng(b) * Größe_Pro_Sektor + 1)
+            End If
+
+        Next b
+    Finally
+        FileClose(File)
+        If hDevice > 0 Then
+            CloseHandle(hDevice)
+            hDevice = 0
         End If
-
-        If b >= EndeSektor Then
-            FilePut(File, RAWRead(Laufwerk_oder_Datei, b, True), b * Größe_Pro_Sektor + 1)
-        End If
-
-    Next b
-
-    FileClose(File)
+    End Try
 
 End Sub
 
@@ -190,25 +217,32 @@ Sub SektorSchreiben(ByVal Laufwerk_oder_Datei As String, _
     Dim File As Integer
 
     Dim puffer As String
+    Dim Sektor(Größe_Pro_Sektor - 1) As Byte
 
     File = FreeFile()
     FileOpen(File, LesenVon, OpenMode.Binary, OpenAccess.Read)
 
-    puffer = Space(Größe_Pro_Sektor)
-    ' CShort throws OverflowException above sector 32767, which is 16 MiB at 512 bytes.
-    For b = StartSektor To EndeSektor
-        My.Application.DoEvents()
-        FileGet(File, puffer, b * Größe_Pro_Sektor + 1)
+    Try
+        For b = StartSektor To EndeSektor
+            My.Application.DoEvents()
+            FileGet(File, Sektor, b * Größe_Pro_Sektor + 1)
+            puffer = SectorEncoding.GetString(Sektor)
 
-        If b < EndeSektor Then
-            Debug.Print(rawwrite(Laufwerk_oder_Datei, CShort(b), puffer, False))
-        End If
+            If b < EndeSektor Then
+                Debug.Print(rawwrite(Laufwerk_oder_Datei, b, puffer, False))
+            End If
 
-        If b >= EndeSektor Then
-            Debug.Print(rawwrite(Laufwerk_oder_Datei, CShort(b), puffer, True))
+            If b >= EndeSektor Then
+                Debug.Print(rawwrite(Laufwerk_oder_Datei, b, puffer, True))
+            End If
+        Next b
+    Finally
+        FileClose(File)
+        If hDevice > 0 Then
+            CloseHandle(hDevice)
+            hDevice = 0
         End If
-    Next b
-    FileClose(File)
+    End Try
 
 End Sub
 

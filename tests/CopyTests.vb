@@ -90,10 +90,40 @@ Public Class CopyTests
         Assert.Equal(New Byte(1474559) {}, File.ReadAllBytes(DriveFile("E")))
     End Sub
 
+    ' A drive that cannot be opened, or a source that ends before the sector, raises an error
+    ' instead of giving an empty or zero-filled sector, and the handle is released.
     <Fact>
-    Public Sub ADriveThatCannotBeOpenedGivesNothing()
-        Assert.Null(RawAccess.RAWRead("\\.\Q:", 0, True))
-        Assert.Equal(0S, RawAccess.rawwrite("\\.\Q:", 0, Space(512), True))
+    Public Sub FailedOpensAndReadsRaiseErrors()
+        Assert.Throws(Of System.ComponentModel.Win32Exception)(Sub() RawAccess.RAWRead("\\.\Q:", 0, True))
+        Assert.Throws(Of System.ComponentModel.Win32Exception)(Sub() RawAccess.rawwrite("\\.\Q:", 0, Space(512), True))
+        File.WriteAllBytes(DriveFile("A"), New Byte(999) {})
+        Assert.Throws(Of IOException)(Sub() RawAccess.RAWRead("\\.\A:", 2, False))
+        Assert.Equal(0, RawAccess.hDevice)
+    End Sub
+
+    ' A sector past 16 MiB and 2 GiB, as on any larger stick, written from an image and read back
+    ' into a copy; the files are sparse.
+    <Fact>
+    Public Sub SectorsBeyond2GiBAreWrittenAndRead()
+        Const Sector As Integer = 4194304
+        Dim image As String = Path.Combine(Drives, "large.img")
+        Dim stick As String = Path.Combine(Drives, "stick.img")
+        Dim copy As String = Path.Combine(Drives, "copy.img")
+        Dim data(511) As Byte
+        Dim read(511) As Byte
+        Array.Copy(FloppyBytes(), data, 512)
+        Using stream As New FileStream(image, FileMode.Create)
+            stream.Position = Sector * 512L
+            stream.Write(data, 0, 512)
+        End Using
+        File.WriteAllBytes(stick, New Byte() {})
+        RawAccess.SektorSchreiben(stick, Sector, Sector, 512, image)
+        RawAccess.SektorLesen(stick, Sector, Sector, 512, copy)
+        Using stream As New FileStream(copy, FileMode.Open)
+            stream.Position = Sector * 512L
+            stream.Read(read, 0, 512)
+        End Using
+        Assert.Equal(data, read)
     End Sub
 
 End Class
