@@ -35,15 +35,9 @@ Module RAWDiskAccess
     Public hDevice As Integer
 
     ''' <summary>
-    ''' Carries each sector's bytes as a string of the same length, one character a byte
-    ''' (ISO-8859-1), whatever the system's default encoding is.
-    ''' </summary>
-    Private ReadOnly SectorEncoding As System.Text.Encoding = System.Text.Encoding.GetEncoding(28591)
-
-    ''' <summary>
     ''' Reads the 512-byte sector at byte offset SectorToRead * 512 (sector 3 starts at byte 1536)
-    ''' and returns it as a string in SectorEncoding. Raises an error if the device cannot be opened
-    ''' or the sector cannot be read.
+    ''' and returns it as a string in RawAccess.SectorEncoding. Raises an error if the device
+    ''' cannot be opened or the sector cannot be read.
     ''' </summary>
     Public Function RAWRead(ByVal rDrive As String, ByVal SectorToRead As Integer, ByVal LastSectorToRead As Boolean) As String
 
@@ -106,7 +100,7 @@ Module RAWDiskAccess
         CopyMemory(bBFromC(0), bWorksheet(0), intTo)
 
         'convert to string
-        strWork = SectorEncoding.GetString(bBFromC)
+        strWork = RawAccess.SectorEncoding.GetString(bBFromC)
 
         ' As long as the next block is not executed the handle remains open
         ' By doing so
@@ -159,7 +153,7 @@ Module RAWDiskAccess
         'this step is not necessary but it saves time
         'so we don't need to open it again and again because ReadFile
         'does not close the handle
-        bDToC = SectorEncoding.GetBytes(writestring)
+        bDToC = RawAccess.SectorEncoding.GetBytes(writestring)
 
         lngMove = SectorToWrite 'Set Lowerbounds and Upperbounds
         lngSectorSize = 512
@@ -229,12 +223,12 @@ Module RAWDiskAccess
                 ' Keeps the form responsive during long sector loops.
                 My.Application.DoEvents()
                 If Zähler < EndeSektor Then
-                    FilePut(Dateinummer, SectorEncoding.GetBytes(RAWRead(Laufwerk_oder_Datei, Zähler, False)), (CLng(Zähler) * Größe_Pro_Sektor) + 1)
+                    FilePut(Dateinummer, RawAccess.SectorEncoding.GetBytes(RAWRead(Laufwerk_oder_Datei, Zähler, False)), (CLng(Zähler) * Größe_Pro_Sektor) + 1)
                 End If
                 ' Only the final sector passes True, so the device handle is closed once, after the
                 ' last read; an error that stops the loop closes it in Finally.
                 If Zähler >= EndeSektor Then
-                    FilePut(Dateinummer, SectorEncoding.GetBytes(RAWRead(Laufwerk_oder_Datei, Zähler, True)), (CLng(Zähler) * Größe_Pro_Sektor) + 1)
+                    FilePut(Dateinummer, RawAccess.SectorEncoding.GetBytes(RAWRead(Laufwerk_oder_Datei, Zähler, True)), (CLng(Zähler) * Größe_Pro_Sektor) + 1)
                 End If
             Next Zähler
         Finally
@@ -266,7 +260,7 @@ Module RAWDiskAccess
             For Zähler = StartSektor To EndeSektor
                 My.Application.DoEvents()
                 FileGet(Dateinummer, Sektor, (Zähler * Größe_Pro_Sektor) + 1, False)
-                StringSektor = SectorEncoding.GetString(Sektor)
+                StringSektor = RawAccess.SectorEncoding.GetString(Sektor)
                 If Zähler < EndeSektor Then
                     Debug.Print(rawwrite(Laufwerk_oder_Datei, Zähler, StringSektor, False))
                 End If
