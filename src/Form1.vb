@@ -42,8 +42,8 @@ Public Class Form1
     End Sub
 
     Private Sub StartWrite()
-        Dim sMoeglichkeit2a As String = My.Resources.Warning1a
-        Dim sMoeglichkeit2b As String = My.Resources.Warning1b
+        Dim sWarning1a As String = My.Resources.Warning1a
+        Dim sWarning1b As String = My.Resources.Warning1b
         Dim sDrive As String = My.Resources.Drive
         Dim sWinTEMP As String = My.Computer.FileSystem.SpecialDirectories.Temp
         Dim Quelle As String = Nothing
@@ -67,7 +67,7 @@ Public Class Form1
             Quelle = "\\.\" & WriteQuelle.Text.Substring(0, 2)
         End If
 
-        If MsgBox(sMoeglichkeit2a & vbNewLine & sMoeglichkeit2b, msg) = MsgBoxResult.Cancel Then
+        If MsgBox(sWarning1a & vbNewLine & sWarning1b, msg) = MsgBoxResult.Cancel Then
             Exit Sub
         End If
 
@@ -97,9 +97,9 @@ Public Class Form1
     '###################### Sub Sprache Auswählen ############################
 
     Sub SelectLang()
-        Dim clspfad As String = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\BootDisk2BootStick", "Sprache", Nothing)
+        Dim sprache As String = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\BootDisk2BootStick", "Sprache", Nothing)
 
-        Select Case clspfad
+        Select Case sprache
             Case "de"
                 ' Index 0 is "Deutsch" and index 1 is "Englisch", matching the names checked in
                 ' ComboBox1_SelectedValueChanged.
@@ -182,18 +182,18 @@ Public Class Form1
     End Sub
     Public Sub New()
         MyBase.New()
-        Dim appPath As String
-        appPath = CStr(My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\BootDisk2BootStick", "Sprache", Nothing))
+        Dim sprache As String
+        sprache = CStr(My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\BootDisk2BootStick", "Sprache", Nothing))
 
         ' If no language is stored yet, English is written and used.
-        If appPath = Nothing Then
+        If sprache = Nothing Then
             My.Computer.Registry.SetValue("HKEY_CURRENT_USER\Software\BootDisk2BootStick", "Sprache", "en")
-            appPath = "en"
+            sprache = "en"
         End If
 
         ' The culture must be set before InitializeComponent, because ApplyResources loads the
         ' texts for the current UI culture.
-        System.Threading.Thread.CurrentThread.CurrentUICulture = New System.Globalization.CultureInfo(appPath)
+        System.Threading.Thread.CurrentThread.CurrentUICulture = New System.Globalization.CultureInfo(sprache)
         InitializeComponent()
     End Sub
 
