@@ -12,7 +12,7 @@ Module RawAccess
 'kernel32.dll
 Private Enum FILE_ACCESS_RIGHTS As UInteger
     GENERIC_READ = &H80000000UI
-    GENERIC_WRITE = 1073741824UI
+    GENERIC_WRITE = &H40000000UI
 End Enum
 Private Enum FILE_FLAGS As UInteger
     WriteThrough = &H80000000UI
@@ -85,11 +85,9 @@ Public hDevice As Integer
 Public ReadOnly SectorEncoding As System.Text.Encoding = System.Text.Encoding.GetEncoding(28591)
 
 Public Function RAWRead(ByVal rDrive As String, ByVal SectorToRead As Integer, ByVal LastSectorToRead As Boolean) As String
-    Dim MaxBuffer As Integer, Result As Integer, ByteCount As Integer, Adresse As Integer
-    Dim Buffer() As Byte, CharBuffer() As Byte
+    Dim MaxBuffer As Integer, Result As Integer, ByteCount As Integer
+    Dim CharBuffer() As Byte
     Dim BytesRead As Integer
-
-    Dim rreturn As String = Nothing
 
     MaxBuffer = 512
     ByteCount = 512
@@ -98,7 +96,7 @@ Public Function RAWRead(ByVal rDrive As String, ByVal SectorToRead As Integer, B
     If hDevice < 1 Then
         hDevice = CType(CreateFile(rDrive, FILE_ACCESS_RIGHTS.GENERIC_READ, IO.FileShare.Read, 0, IO.FileMode.Open, 0, IntPtr.Zero), Integer)
     End If
-    If hDevice = (-1) Then
+    If hDevice = INVALID_HANDLE_VALUE Then
         Throw New System.ComponentModel.Win32Exception()
     End If
 
@@ -107,8 +105,7 @@ Public Function RAWRead(ByVal rDrive As String, ByVal SectorToRead As Integer, B
     Dim OffsetHigh As Integer = SectorToRead >> 23
     Result = SetFilePointer(hDevice, SectorToRead << 9, OffsetHigh, FILE_BEGIN)
 
-    ReDim Buffer(ByteCount - 1)
-    ReDim CharBuffer(1 * MaxBuffer - 1)
+    ReDim CharBuffer(MaxBuffer - 1)
 
     Result = ReadFile(hDevice, CharBuffer, UBound(CharBuffer) + 1, BytesRead, 0)
     ' A failed read, or one past the end of the source, is an error and not a zero-filled sector.
@@ -119,23 +116,21 @@ Public Function RAWRead(ByVal rDrive As String, ByVal SectorToRead As Integer, B
     End If
     ' The sector's bytes are carried as a string; rawwrite turns them back into bytes with the
     ' same encoding.
-    rreturn = SectorEncoding.GetString(CharBuffer)
+    RAWRead = SectorEncoding.GetString(CharBuffer)
 
     If LastSectorToRead = True Then
         CloseHandle(hDevice)
         hDevice = 0
     End If
-    RAWRead = rreturn
 End Function
 
 Public Function rawwrite(ByVal rDrive As String, ByVal SectorToWrite As Integer, ByVal writestring As String, ByVal LastSectorToWrite As Boolean) As Short
 
-    Dim MaxBuffer As Integer, ByteCounts As Integer
+    Dim ByteCounts As Integer
     Dim charBuffer() As Byte
 
     Dim bytesWritten As Integer
 
-    MaxBuffer = 512
     ByteCounts = 512
     charBuffer = SectorEncoding.GetBytes(writestring)
     ' The write always sends 512 bytes; a shorter writestring is padded with zeros.
@@ -173,7 +168,6 @@ Sub SektorLesen(ByVal Laufwerk_oder_Datei As String, _
     'Alle Einträge in Bytes
     Dim b As Integer
     Dim File As Integer
-    Dim Puffer As String
 
     File = FreeFile()
 
@@ -213,7 +207,7 @@ Sub SektorSchreiben(ByVal Laufwerk_oder_Datei As String, _
     'Datei/Laufwerk Lesen, Ab Sektor bis Sektor schreiben
     'Alle Einträge in Bytes
 
-    Dim b
+    Dim b As Integer
     Dim File As Integer
 
     Dim puffer As String
@@ -225,7 +219,7 @@ Sub SektorSchreiben(ByVal Laufwerk_oder_Datei As String, _
     Try
         For b = StartSektor To EndeSektor
             My.Application.DoEvents()
-            FileGet(File, Sektor, b * Größe_Pro_Sektor + 1)
+            FileGet(File, Sektor, CLng(b) * Größe_Pro_Sektor + 1)
             puffer = SectorEncoding.GetString(Sektor)
 
             If b < EndeSektor Then
