@@ -42,17 +42,15 @@ Module RAWDiskAccess
     Public Function RAWRead(ByVal rDrive As String, ByVal SectorToRead As Integer, ByVal LastSectorToRead As Boolean) As String
 
         'Variables used by this function
-        Dim lo As Boolean
         Dim bhi As Integer
         Dim strWork As String
         Dim bBFromC As Byte()
         Dim bWorksheet As Byte()
         Dim lByteOffset As Integer
         Dim lBytesRead As Integer    'number of bytes read
-        Dim lngMove As Object
-        Dim lngSectorSize As Object
-        Dim intFrom As Object
-        Dim intTo As Object
+        Dim lngMove As Integer
+        Dim lngSectorSize As Integer
+        Dim intTo As Integer
 
         'initialize
         strWork = Nothing
@@ -86,7 +84,7 @@ Module RAWDiskAccess
         'allocate the buffer
         ReDim bBFromC(0 To intTo - 1)
         'allocate the worksheet
-        ReDim bWorksheet(0 To 1 * lngSectorSize - 1)
+        ReDim bWorksheet(0 To lngSectorSize - 1)
 
         'read Windows prefetched sector data into worksheet
         ' A failed read, or one past the end of the disk, is an error and not a zero-filled sector.
@@ -127,16 +125,13 @@ Module RAWDiskAccess
     ''' </summary>
     Function rawwrite(ByVal rDrive As String, ByVal SectorToWrite As Integer, ByVal writestring As String, ByVal LastSectorToWrite As Boolean) As Short
         'Variables used by this function
-        Dim sngResult As Single
         Dim strWork As String
         Dim bDToC As Byte()
         Dim bWorksheet As Byte()
         Dim lByteOffset As Integer
         Dim lBytesWritten As Integer    'number of bytes to be written
-        Dim lngMove As Object
-        Dim lngSectorSize As Object
-        Dim intFrom As Object
-        Dim intTo As Object
+        Dim lngMove As Integer
+        Dim lngSectorSize As Integer
         Dim bnum, holdmove As Integer
         'initialize
         strWork = Nothing
@@ -170,7 +165,7 @@ Module RAWDiskAccess
         If hDevice = INVALID_HANDLE_VALUE Then Throw New System.ComponentModel.Win32Exception()
 
         'Allocate the worksheet
-        ReDim bWorksheet(0 To (1 * lBytesWritten - 1))
+        ReDim bWorksheet(0 To lBytesWritten - 1)
 
         'Copy the 0 frag sector to the worksheet; a shorter sector leaves zeros at its end
         CopyMemory(bWorksheet(0), bDToC(0), Math.Min(bDToC.Length, lBytesWritten))
@@ -208,7 +203,6 @@ Module RAWDiskAccess
     ''' </summary>
     Public Sub SektorLesen(ByVal Laufwerk_oder_Datei As String, ByVal StartSektor As Integer, ByVal EndeSektor As Integer, ByVal Größe_Pro_Sektor As Integer, ByVal SpeichernNach As String)
         Dim Dateinummer As Integer
-        Dim Text As String
         Dim Zähler As Integer
 
 
@@ -247,8 +241,7 @@ Module RAWDiskAccess
     ''' </summary>
     Public Sub SektorSchreiben(ByVal Laufwerk_oder_Datei As String, ByVal StartSektor As Integer, ByVal EndeSektor As Integer, ByVal Größe_Pro_Sektor As Integer, ByVal LesenVon As String)
         Dim Dateinummer As Integer
-        Dim Text As String
-        Dim Zähler
+        Dim Zähler As Integer
         Dim StringSektor As String
         Dim Sektor(Größe_Pro_Sektor - 1) As Byte
 
@@ -259,7 +252,7 @@ Module RAWDiskAccess
         Try
             For Zähler = StartSektor To EndeSektor
                 My.Application.DoEvents()
-                FileGet(Dateinummer, Sektor, (Zähler * Größe_Pro_Sektor) + 1, False)
+                FileGet(Dateinummer, Sektor, (CLng(Zähler) * Größe_Pro_Sektor) + 1, False)
                 StringSektor = RawAccess.SectorEncoding.GetString(Sektor)
                 If Zähler < EndeSektor Then
                     Debug.Print(rawwrite(Laufwerk_oder_Datei, Zähler, StringSektor, False))
